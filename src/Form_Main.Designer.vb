@@ -364,7 +364,7 @@ Partial Class Form_Main
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Form_Main"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "My Network Speed"
         Me.TopMost = True
         CType(Me.PB_Arrow_Left, System.ComponentModel.ISupportInitialize).EndInit()
