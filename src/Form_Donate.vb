@@ -16,25 +16,21 @@ Public Class Form_Donate
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.StartPosition = FormStartPosition.CenterScreen
-        Me.ClientSize = New Size(320, 130)
+        Me.ClientSize = New Size(340, 140)
         Label_Info.Location = New Point(10, 10)
-        Label_Info.Size = New Size(300, 40)
+        Label_Info.Size = New Size(320, 50)
         Label_Info.Text = "Donate and the donation icon will not be displayed anymore!" & vbNewLine & "Already donated? Register the e-mail you used."
         Button_Donate.Text = "Donate"
-        Button_Donate.Location = New Point(10, 55)
-        TB_Email.Location = New Point(10, 95)
-        TB_Email.Size = New Size(215, 20)
+        Button_Donate.Location = New Point(10, 65)
+        TB_Email.Location = New Point(10, 105)
+        TB_Email.Size = New Size(235, 20)
         Button_Register.Text = "Register"
-        Button_Register.Location = New Point(235, 93)
+        Button_Register.Location = New Point(255, 103)
         Me.Controls.AddRange(New Control() {Label_Info, Button_Donate, TB_Email, Button_Register})
     End Sub
 
     Private Sub Button_Donate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_Donate.Click
-        Try
-            Process.Start(PRG_Web & "donate")
-        Catch ex As Exception
-            Update_LOG("ERROR [Button_Donate_Click] [" & ex.Message & "]", False, "", False)
-        End Try
+        WEB_Open("donate")
     End Sub
 
     Private Sub Button_Register_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_Register.Click

@@ -47,17 +47,24 @@ Module Module_WEB
         If pLatest > New Version(PRG_Version) Then
             If my_MsgBox("A new version of " & PRG_Name & " is available: " & pLatest.ToString & vbNewLine & vbNewLine & "Do you want to download it?", MessageBoxIcon.Question, True) = DialogResult.Yes Then
                 Form_Main.Timer_Close.Enabled = True
-                Try
-                    Process.Start(PRG_Web & "download")
-                Catch ex As Exception
-                    Update_LOG("ERROR [WEB_CheckUpdate(download)] [" & ex.Message & "]", False, "", False)
-                End Try
+                WEB_Open("download")
             End If
         ElseIf Not pSilent Then
             my_MsgBox(PRG_Name & " is up to date (version " & PRG_Version & ").", MessageBoxIcon.Information, False)
         End If
         Return True
     End Function
+
+    ''' <summary>
+    ''' Open a page of the server in the browser; a failure is only logged.
+    ''' </summary>
+    Public Sub WEB_Open(ByVal pPage As String)
+        Try
+            Process.Start(PRG_Web & pPage)
+        Catch ex As Exception
+            Update_LOG("ERROR [WEB_Open(" & pPage & ")] [" & ex.Message & "]", False, "", False)
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Compare the MD5 of the running exe with the checksum published for this version.
