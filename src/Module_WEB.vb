@@ -30,7 +30,7 @@ Module Module_WEB
 
     ''' <summary>
     ''' Ask the server for the latest version; True when it answered. A newer version offers
-    ''' the download and closes the program 10 s later.
+    ''' the download and closes the program 10 s later. pOwner is Nothing in every call.
     ''' </summary>
     Public Function WEB_CheckUpdate(ByVal pSilent As Boolean, ByVal pOwner As Form) As Boolean
         Dim pLatest As Version
