@@ -257,12 +257,19 @@ Public Class Form_Main
             Dim pNetworkInterface As String = UCase(Config_Read("networkInterface", "", False))
 
             'Reset all network counters and tsm menu items
+            If PRV_PCounter IsNot Nothing Then
+                For Each pCounter As str_Counter In PRV_PCounter
+                    If pCounter.pCounterR IsNot Nothing Then pCounter.pCounterR.Dispose()
+                    If pCounter.pCounterS IsNot Nothing Then pCounter.pCounterS.Dispose()
+                Next
+            End If
             While TSM_NetInterface.DropDownItems.Count <> 0
                 ' Disposing a menu item also removes it from DropDownItems, so index 0 is always
                 ' the next item and the loop ends when the list is empty.
                 TSM_NetInterface.DropDownItems(0).Dispose()
             End While
             ReDim PRV_PCounter(0)
+            PRV_NetworkInterface = -1
 
             For Each instance In NIC.GetInstanceNames()
 
@@ -378,7 +385,7 @@ Public Class Form_Main
                 End If
             End If
             my_MsgBox("The application will close. Please fix this error and execute again the software.", MessageBoxIcon.Information, False)
-            ' Form_Main_Load exits the program when this returns False.
+            ' Form_Main_Load and the manual refresh exit the program when this returns False.
             Return False
         End If
 
@@ -736,7 +743,11 @@ Public Class Form_Main
     ''' Manually refresh list of the network adapters
     ''' </summary>
     Private Sub TSM_RefreshAdapter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSM_RefreshAdapter.Click
-        refreshNetworkAdapters()
+        If Not refreshNetworkAdapters() Then
+            'Network adapter not found! Close the program.
+            PRG_Exit = True
+            Application.Exit()
+        End If
     End Sub
 
     ''' <summary>

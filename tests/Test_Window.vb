@@ -68,6 +68,12 @@ Public Class Test_Window
         F.TSM_RefreshAdapter.PerformClick()
         Assert.True(Before.IsDisposed)
         Assert.Equal({"lo"}, Checked(F.TSM_NetInterface.DropDownItems))
+        ' The monitored adapter has gone away: the refresh falls back to a present one.
+        Config_Save("networkInterface", "gone0", "", False, False)
+        Using Boxes As New MsgBoxes
+            F.TSM_RefreshAdapter.PerformClick()
+        End Using
+        Assert.Equal({Config_Read("networkInterface", "", False)}, Checked(F.TSM_NetInterface.DropDownItems))
     End Sub
 
     <Fact> Sub BrokenCounters_TellLogReportAndCloseTheProgram()
