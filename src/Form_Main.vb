@@ -435,23 +435,23 @@ Public Class Form_Main
             ' NextValue, so the first tick shows 0. Example: 1,536,000 B/s / 1024 = 1500,
             ' formatted as "1,500" in a culture that groups thousands; anything under 0.5 KB/s
             ' rounds to "0".
-            Dim KB_UP As String = FormatNumber(PRV_PCounter(PRV_NetworkInterface).pCounterR.NextValue / 1024, 0)
-            Dim KB_DOWN As String = FormatNumber(PRV_PCounter(PRV_NetworkInterface).pCounterS.NextValue / 1024, 0)
+            Dim KB_IN As String = FormatNumber(PRV_PCounter(PRV_NetworkInterface).pCounterR.NextValue / 1024, 0)
+            Dim KB_OUT As String = FormatNumber(PRV_PCounter(PRV_NetworkInterface).pCounterS.NextValue / 1024, 0)
 
             'SHOW A BLACK LOADING BAR IF SPEED IS 0 KB/s
-            If KB_UP = "0" Then
+            If KB_IN = "0" Then
                 PB_Arrow_Left.Image = PB_Arrow_Left_BW.Image
             Else
                 PB_Arrow_Left.Image = PB_Arrow_Left_CL.Image
             End If
-            If KB_DOWN = "0" Then
+            If KB_OUT = "0" Then
                 PB_Arrow_Right.Image = PB_Arrow_Right_BW.Image
             Else
                 PB_Arrow_Right.Image = PB_Arrow_Right_CL.Image
             End If
 
-            Label_Speed_R.Text = KB_UP & " KB/s"
-            Label_Speed_S.Text = KB_DOWN & " KB/s"
+            Label_Speed_R.Text = KB_IN & " KB/s"
+            Label_Speed_S.Text = KB_OUT & " KB/s"
 
             ' NotifyIcon.Text must not exceed 63 characters or the assignment throws, so the
             ' tooltip is cut to 63; a long adapter speed string loses its tail rather than failing
