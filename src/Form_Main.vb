@@ -527,10 +527,10 @@ Public Class Form_Main
     ''' <param name="my_Hide"></param>
     Private Sub setFormLocation(Optional ByVal my_Hide As Boolean = False)
         'AGGIUNGO SPAZIO AI COMPONENTI PER ROTONDO
-        Dim PB As String = Config_Read("positionX", "", False)
-        Dim PH As String = Config_Read("positionY", "", False)
+        Dim pPositionX As String = Config_Read("positionX", "", False)
+        Dim pPositionY As String = Config_Read("positionY", "", False)
         Dim pExtraWidth As Integer = 0
-        Dim pExtraHeigt As Integer = 0
+        Dim pExtraHeight As Integer = 0
 
         If PRG_Donate Then
             'USER IS A DONOT, HIDE ICON DONATATE
@@ -540,15 +540,15 @@ Public Class Form_Main
             ' Icon size plus a 1-px gap. With the 57 x 18 designer icon the horizontal form is 190
             ' + 58 = 248 wide and the vertical form 36 + 19 = 55 high.
             pExtraWidth = PB_PayPal.Width + 1
-            pExtraHeigt = PB_PayPal.Height + 1
+            pExtraHeight = PB_PayPal.Height + 1
         End If
 
         If PRV_WindowStyle = "H" Then
             Config_Save("windowStyle", "H", "", False, False)
             'ORIZONTALE STYLE MODE
-            Me.Size = New Point(190 + pExtraWidth, 18)
+            Me.Size = New Size(190 + pExtraWidth, 18)
             PB_PayPal.Location = New Point(0, 0)
-            Label_Line.Size = New Point(1, 16)
+            Label_Line.Size = New Size(1, 16)
             Label_Line.Visible = True
 
             PB_Arrow_Left.Location = New Point(pExtraWidth + 2, 1)
@@ -562,14 +562,14 @@ Public Class Form_Main
         Else
             Config_Save("windowStyle", "V", "", False, False)
             'VERTICAL STYLE MODE
-            Me.Size = New Point(90, 36 + pExtraHeigt)
+            Me.Size = New Size(90, 36 + pExtraHeight)
             PB_PayPal.Location = New Point(17, 0)
             Label_Line.Visible = False
 
-            PB_Arrow_Left.Location = New Point(2, 1 + pExtraHeigt)
-            Label_Speed_R.Location = New Point(18, 3 + pExtraHeigt)
-            PB_Arrow_Right.Location = New Point(2, 18 + pExtraHeigt)
-            Label_Speed_S.Location = New Point(18, 20 + pExtraHeigt)
+            PB_Arrow_Left.Location = New Point(2, 1 + pExtraHeight)
+            Label_Speed_R.Location = New Point(18, 3 + pExtraHeight)
+            PB_Arrow_Right.Location = New Point(2, 18 + pExtraHeight)
+            Label_Speed_S.Location = New Point(18, 20 + pExtraHeight)
         End If
 
 
@@ -586,11 +586,11 @@ Public Class Form_Main
             Config_Save("minimizedTray", "N", "", False, False)
             ' Empty saved coordinates mean the default spot: 100 px left of the primary working
             ' area's right edge, 2 px from the top.
-            If PB = "" Or PH = "" Then
+            If pPositionX = "" Or pPositionY = "" Then
                 Me.Location = New Point(Screen.PrimaryScreen.WorkingArea.Width - Me.Width - 100, 2)
             Else
                 ' Saved coordinates must fit Int16 (-32768 to 32767).
-                Me.Location = New Point(Convert.ToInt16(PB), Convert.ToInt16(PH))
+                Me.Location = New Point(Convert.ToInt16(pPositionX), Convert.ToInt16(pPositionY))
             End If
 
             'CK IF THE SAVED POSITION IS VALID WITH THIS MONITORS STATUS
