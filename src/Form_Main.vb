@@ -321,7 +321,7 @@ Public Class Form_Main
                         ' these fragments; otherwise the block below takes the first item.
                         If InStr(pNet, "INTEL") > 0 Or InStr(pNet, "REALTEK") > 0 Or InStr(pNet, "NETWORK") > 0 Or InStr(pNet, "GIGABIT") > 0 Then
                             pItem.Checked = True
-                            PRV_NetworkInterface = Convert.ToInt16(pItem.Tag)
+                            PRV_NetworkInterface = CInt(pItem.Tag)
                             Exit For
                         End If
                     Next
@@ -329,7 +329,7 @@ Public Class Form_Main
                     If PRV_NetworkInterface = -1 Then
                         For Each pItem As ToolStripMenuItem In TSM_NetInterface.DropDownItems
                             pItem.Checked = True
-                            PRV_NetworkInterface = Convert.ToInt16(pItem.Tag)
+                            PRV_NetworkInterface = CInt(pItem.Tag)
                             Exit For
                         Next
                     End If
@@ -488,7 +488,7 @@ Public Class Form_Main
 
         ' Tag is the index into PRV_PCounter; the instance name, not the index, is saved so the
         ' choice survives a reordered adapter list.
-        PRV_NetworkInterface = Convert.ToInt16(sender.tag)
+        PRV_NetworkInterface = CInt(sender.tag)
         'SAVE SETTING
         Config_Save("networkInterface", sender.text, "", False, False)
 
